@@ -218,12 +218,12 @@ Public Class POPurcVari
         ' recctr starts at -1 so the first item lands in row 0.
         recctr = -1
         Dim slitmser As Integer = 0
-        Dim curitmid As Double = 0
+        Dim curitmid As String = ""
         For i As Integer = 0 To dtTable.Rows.Count - 1
-            ' A new row starts whenever the numeric value of itemcode changes. Later rates of the
-            ' same item fill the next column to the right.
-            If Not Val(dtTable.Rows(i)("itemcode")) = curitmid Then
-                curitmid = Val(dtTable.Rows(i)("itemcode"))
+            ' A new row starts whenever itemcode changes. Later rates of the same item fill the
+            ' next column to the right.
+            If recctr < 0 OrElse Not dtTable.Rows(i)("itemcode").ToString = curitmid Then
+                curitmid = dtTable.Rows(i)("itemcode").ToString
                 Application.DoEvents()
                 slitmser = slitmser + 1
                 recctr = recctr + 1

@@ -22,11 +22,12 @@ Public Class POPurcVariTests
         Using cn As New MySqlConnection(dsnCompStr.Replace(";commandinterceptors=MODPOPURCVARI.TsqlInterceptor,TsqlStub", ""))
             cn.Open()
             Call New MySqlCommand("delete from ictran; delete from icitems;" &
-                "insert into icitems values ('1001','Steel Bolt'),('1002','Copper Wire'),('1003','PVC Pipe');" &
+                "insert into icitems values ('1001','Steel Bolt'),('1002','Copper Wire'),('1003','PVC Pipe'),('AB1','Brass Nut'),('AB2','Brass Cap');" &
                 "insert into ictran values ('1001','PUR','2026-03-02',12.5,0),('1001','PUR','2026-03-03 14:00',10,0)," &
                 "('1001','PUR','2026-03-05',12.5,null),('1001','PUR','2026-03-06',1234.5,0),('1002','PUR','2026-03-04',8,0)," &
                 "('1002','PUR','2026-03-07',9,1),('1002','SAL','2026-03-07',15,0),('1003','PUR','2026-02-28 23:59',5,0)," &
-                "('1003','PUR','2026-03-10 23:59',7,0)", cn).ExecuteNonQuery()
+                "('1003','PUR','2026-03-10 23:59',7,0),('0042','PUR','2026-04-01',3,0),('AB1','PUR','2026-04-01',4,0)," &
+                "('AB1','PUR','2026-04-02',6,0),('AB2','PUR','2026-04-03',5,0)", cn).ExecuteNonQuery()
         End Using
     End Sub
 
@@ -92,6 +93,13 @@ Public Class POPurcVariTests
             Dim seen As List(Of Form) = WhenDialog(Sub(dlg) dlg.Close())
             frm.cmdShowReport.PerformClick()
             Assert.Single(seen)
+
+            ' Item codes are kept as they are: letters and leading zeros neither merge nor change them.
+            frm.itemcdfm.Text = ""
+            frm.dateto.Value = #4/30/2026#
+            frm.datefm.Value = #4/1/2026#
+            frm.cmdShowReport.PerformClick()
+            Assert.Equal("1,0042,,3,|2,AB1,Brass Nut,4,6|3,AB2,Brass Cap,5,", Grid(frm))
         End Using
     End Sub
 
