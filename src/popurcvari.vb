@@ -43,13 +43,13 @@ Public Class POPurcVari
     ''' <summary>
     ''' Each resize re-centres the form on the working area of the screen it is on.
     ''' </summary>
-    Private Sub GLChrtCtrl_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub POPurcVari_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Dim rect As Rectangle = Screen.FromControl(Me).WorkingArea
         Me.Top = rect.Top + ((rect.Height / 2) - (Me.Height / 2))
         Me.Left = rect.Left + ((rect.Width / 2) - (Me.Width / 2))
     End Sub
 
-    Private Sub GLTranlist_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub POPurcVari_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' ActiInit makes the load steps run only on the first Load.
         If ActiInit <= 0 Then
             ActiInit = 1
@@ -95,12 +95,12 @@ Public Class POPurcVari
         dateto.Value = CDate(Format$(mdateto, sDTDefaultFMT).ToString)
     End Sub
 
-    Private Sub h_acctcdfm_Click(sender As Object, e As EventArgs) Handles h_itemcdfm.Click
+    Private Sub h_itemcdfm_Click(sender As Object, e As EventArgs) Handles h_itemcdfm.Click
         itemcdfm.Text = HelpShow("itemcode", Me.Name, itemcdfm.Text, "itemcode", "")
         itemcdfm.Focus()
     End Sub
 
-    Private Sub acctcdfm_KeyDown(sender As Object, e As KeyEventArgs) Handles itemcdfm.KeyDown
+    Private Sub itemcdfm_KeyDown(sender As Object, e As KeyEventArgs) Handles itemcdfm.KeyDown
         If e.KeyCode = Keys.F2 Then
             itemcdfm.Text = HelpShow("itemcode", Me.Name, itemcdfm.Text, "itemcode", "")
             itemcdfm.Focus()
@@ -370,7 +370,7 @@ Public Class POPurcVari
         ConvertToHtmlFile = strbhtml.ToString()
     End Function
 
-    Private Sub GLTranlist_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+    Private Sub POPurcVari_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         Me.Cursor = Cursors.Default
     End Sub
 
