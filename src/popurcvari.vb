@@ -24,7 +24,7 @@ Public Class POPurcVari
         Dim KeyCode As Keys = CType(msg.WParam.ToInt32(), Keys)
         Select Case KeyCode
             Case Keys.Enter
-                Select Case Me.ActiveControl.GetType().Name.Trim().ToString().ToUpper()
+                Select Case Me.ActiveControl.GetType().Name.Trim().ToUpper()
                     Case "TextBox".ToUpper()
                         SendKeys.Send("{tab}")
                         Return True
@@ -70,10 +70,10 @@ Public Class POPurcVari
 
         ' sAccess holds one flag per character: add, edit, delete, print. If the string is too
         ' short, Mid$ returns "" and the flag becomes False.
-        AlowAdd = If(Mid$(sAccess, 1, 1) = "1", True, False)
-        AlowEdt = If(Mid$(sAccess, 2, 1) = "1", True, False)
-        AlowDel = If(Mid$(sAccess, 3, 1) = "1", True, False)
-        AlowPrnt = If(Mid$(sAccess, 4, 1) = "1", True, False)
+        AlowAdd = Mid$(sAccess, 1, 1) = "1"
+        AlowEdt = Mid$(sAccess, 2, 1) = "1"
+        AlowDel = Mid$(sAccess, 3, 1) = "1"
+        AlowPrnt = Mid$(sAccess, 4, 1) = "1"
 
         ' A missing or unreadable parameter file keeps the current mdatefm or mdateto value.
         On Error Resume Next
@@ -89,10 +89,10 @@ Public Class POPurcVari
         datefm.CustomFormat = sDTDefaultFMT
         ' The stored date is formatted and then read back with CDate, so it must parse in the
         ' current culture's date settings.
-        datefm.Value = CDate(Format$(mdatefm, sDTDefaultFMT).ToString)
+        datefm.Value = CDate(Format$(mdatefm, sDTDefaultFMT))
         dateto.Format = DateTimePickerFormat.Custom
         dateto.CustomFormat = sDTDefaultFMT
-        dateto.Value = CDate(Format$(mdateto, sDTDefaultFMT).ToString)
+        dateto.Value = CDate(Format$(mdateto, sDTDefaultFMT))
     End Sub
 
     Private Sub h_itemcdfm_Click(sender As Object, e As EventArgs) Handles h_itemcdfm.Click
@@ -108,8 +108,8 @@ Public Class POPurcVari
     End Sub
 
     Private Sub cmdShowReport_Click(sender As Object, e As EventArgs) Handles cmdShowReport.Click
-        mdatefm = Format$(datefm.Value, sDTDefaultFMT).ToString
-        mdateto = Format$(dateto.Value, sDTDefaultFMT).ToString
+        mdatefm = Format$(datefm.Value, sDTDefaultFMT)
+        mdateto = Format$(dateto.Value, sDTDefaultFMT)
         On Error Resume Next
         ' The chosen range is saved so the next load starts with the same dates.
         IO.File.WriteAllText(sStartupPath & "\parameters\datefm.txt", Format$(mdatefm, sDtQuery))
@@ -275,8 +275,7 @@ Public Class POPurcVari
 
             Me.Cursor = Cursors.Default
 
-            Dim strbhtml As String = ""
-            strbhtml = ConvertToHtmlFile()
+            Dim strbhtml As String = ConvertToHtmlFile()
             Me.Cursor = Cursors.Default
             Dim frmx As New ShowHTMLRpt
             With frmx
