@@ -291,7 +291,6 @@ Public Class POPurcVari
     ''' becomes "1,234.50" and 5 becomes "05.00".
     ''' </summary>
     Private Function ConvertToHtmlFile() As String
-        Dim gclass As String = ""
         Dim strbhtml As New System.Text.StringBuilder()
         strbhtml.Append("<html xmlns='http://www.w3.org/1999/xhtml'>")
         strbhtml.Append("<head>")
@@ -315,10 +314,7 @@ Public Class POPurcVari
         mQuery += "sum(isnull(dt.purqty,0)) as purqty,sum(isnull(dt.prtqty,0)) as prtqty,"
         mQuery += "sum(isnull(dt.netpur,0)) as netpur,"
 
-        Dim errchk As String = ""
-        errchk = "SER,ITEMID,ITEMNAME"
-        Dim prccol As String = ""
-        prccol = ""
+        Dim textcols As String = "SER,ITEMID,ITEMNAME"
 
         strbhtml.Append("<p class='ex1'>")
         strbhtml.Append("<table width='100%' align='center' border='1px' cellpadding='5' cellspacing='0' ")
@@ -334,8 +330,8 @@ Public Class POPurcVari
             strbhtml.Append("<tr align='left' valign='top'>")
             For j As Integer = 0 To DataGridView1.Columns.Count - 1
                 ' This is a substring test against the upper-cased column name. "RATE_n" does not
-                ' appear in errchk, so rate columns take the numeric branch.
-                If errchk.Contains(DataGridView1.Columns(j).Name.ToUpper) Then
+                ' appear in textcols, so rate columns take the numeric branch.
+                If textcols.Contains(DataGridView1.Columns(j).Name.ToUpper) Then
                     strbhtml.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
                     ' Items with fewer rates than maxcols leave trailing cells empty, and those
                     ' print as a non-breaking space.
